@@ -506,7 +506,7 @@ Public Class BillsRangeSelector
                     temp = (pos - 1 - (SmallerValueSlider.Width - 1)) * (cMaximum - cMinimum) / (ControlLargerDimension - SmallerValueSlider.Width - LargerValueSlider.Width) + cMinimum
                 ElseIf (cOrientation = OrientationOption.Vertical) Then ' vertical
                     pos = e.Location.Y - OffsetXY
-                    temp = (ControlLargerDimension - pos - SmallerValueSlider.Width - 1) * (cMaximum - cMinimum) / (ControlLargerDimension - SmallerValueSlider.Height - LargerValueSlider.Height) + cMinimum
+                    temp = (ControlLargerDimension - pos - SmallerValueSlider.Height - LargerValueSlider.Height) * (cMaximum - cMinimum) / (ControlLargerDimension - SmallerValueSlider.Height - LargerValueSlider.Height) + cMinimum
                 End If
 
                 ' The bigger value may go as low as Minimum + MinimumGap. The smaller value is
