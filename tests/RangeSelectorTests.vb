@@ -42,10 +42,10 @@ Public Class RangeSelectorTests
         Assert.Equal({smaller, bigger}, {Selector.ValueSmaller, Selector.ValueBigger})
     End Sub
 
-    ' Raises the picture box's own mouse event, which runs the control's handler.
+    ' Raises the picture box's own mouse event, which runs the control's handler. OnMouseLeave
+    ' takes plain EventArgs, which the mouse arguments are too.
     Sub Mouse(eventName As String, button As MouseButtons, x As Integer, y As Integer)
-        Dim args As EventArgs = New MouseEventArgs(button, 1, x, y, 0)
-        If eventName = "OnMouseLeave" Then args = EventArgs.Empty
+        Dim args As New MouseEventArgs(button, 1, x, y, 0)
         GetType(Control).GetMethod(eventName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Selector.Controls(0), {args})
     End Sub
 
