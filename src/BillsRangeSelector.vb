@@ -190,7 +190,11 @@ Public Class BillsRangeSelector
                         ValueBigger = cValueBigger
                         RaiseEvent ValueBiggerChanged()
                     Else
-                        ' If we can not make room at either end then use the minimum/maximum gap
+                        ' With no room at either end the values spread to Minimum and Maximum.
+                        cValueSmaller = cMinimum
+                        cValueBigger = cMaximum
+                        RaiseEvent ValueSmallerChanged()
+                        RaiseEvent ValueBiggerChanged()
                     End If
                 End If
                 DrawSliders()
@@ -313,6 +317,8 @@ Public Class BillsRangeSelector
 
         Dim bm As New Bitmap(pb.Width, pb.Height)
         Dim gr As Graphics
+        Dim unselectedBrush As New SolidBrush(ValueBarUnselectedColor)
+        Dim selectedBrush As New SolidBrush(ValueBarSelectedColor)
 
         gr = Graphics.FromImage(bm)
         gr.SmoothingMode = SmoothingMode.None
@@ -326,15 +332,15 @@ Public Class BillsRangeSelector
 
             ' The bar is centred across the control. Example: height 20 at 50% gives top 5 and
             ' thickness 10.
-            gr.FillRectangle(New SolidBrush(ValueBarUnselectedColor), SmallerValueSlider.Width - 1, CSng(ControlSmallerDimension * 0.5 * (1 - cBarHeightPercent / 100)), ControlLargerDimension - SmallerValueSlider.Width - LargerValueSlider.Width, CSng(ControlSmallerDimension * cBarHeightPercent / 100))
+            gr.FillRectangle(unselectedBrush, SmallerValueSlider.Width - 1, CSng(ControlSmallerDimension * 0.5 * (1 - cBarHeightPercent / 100)), ControlLargerDimension - SmallerValueSlider.Width - LargerValueSlider.Width, CSng(ControlSmallerDimension * cBarHeightPercent / 100))
             ' The selected part runs from the smaller pointer's inner edge to the larger pointer's
             ' inner edge.
-            gr.FillRectangle(New SolidBrush(ValueBarSelectedColor), SmallerValueSliderPosition + SmallerValueSlider.Width - 1, CSng(ControlSmallerDimension * 0.5 * (1 - cBarHeightPercent / 100)), LargerValueSliderPosition - SmallerValueSliderPosition - LargerValueSlider.Width + 1, CSng(ControlSmallerDimension * cBarHeightPercent / 100))
+            gr.FillRectangle(selectedBrush, SmallerValueSliderPosition + SmallerValueSlider.Width - 1, CSng(ControlSmallerDimension * 0.5 * (1 - cBarHeightPercent / 100)), LargerValueSliderPosition - SmallerValueSliderPosition - LargerValueSlider.Width + 1, CSng(ControlSmallerDimension * cBarHeightPercent / 100))
 
         ElseIf (cOrientation = OrientationOption.Vertical) Then ' vertical
             ' Vertical bars start below the larger pointer, which sits at the top.
-            gr.FillRectangle(New SolidBrush(ValueBarUnselectedColor), CSng(ControlSmallerDimension * 0.5 * (1 - cBarHeightPercent / 100)), LargerValueSlider.Height, CSng(ControlSmallerDimension * cBarHeightPercent / 100), ControlLargerDimension - SmallerValueSlider.Height - LargerValueSlider.Height)
-            gr.FillRectangle(New SolidBrush(ValueBarSelectedColor), CSng(ControlSmallerDimension * 0.5 * (1 - cBarHeightPercent / 100)), LargerValueSliderPosition + LargerValueSlider.Height - 1, CSng(ControlSmallerDimension * cBarHeightPercent / 100), SmallerValueSliderPosition - LargerValueSliderPosition - LargerValueSlider.Height + 1)
+            gr.FillRectangle(unselectedBrush, CSng(ControlSmallerDimension * 0.5 * (1 - cBarHeightPercent / 100)), LargerValueSlider.Height, CSng(ControlSmallerDimension * cBarHeightPercent / 100), ControlLargerDimension - SmallerValueSlider.Height - LargerValueSlider.Height)
+            gr.FillRectangle(selectedBrush, CSng(ControlSmallerDimension * 0.5 * (1 - cBarHeightPercent / 100)), LargerValueSliderPosition + LargerValueSlider.Height - 1, CSng(ControlSmallerDimension * cBarHeightPercent / 100), SmallerValueSliderPosition - LargerValueSliderPosition - LargerValueSlider.Height + 1)
 
         End If
 
@@ -347,7 +353,13 @@ Public Class BillsRangeSelector
             gr.DrawImage(LargerValueSlider, 0, LargerValueSliderPosition)
         End If
 
+        gr.Dispose()
+        unselectedBrush.Dispose()
+        selectedBrush.Dispose()
+        ' The picture shown until now is released once the new one replaces it.
+        Dim oldImage As Image = pb.Image
         pb.Image = bm
+        If oldImage IsNot Nothing Then oldImage.Dispose()
         ' Refresh repaints at once so the pointer follows the mouse during a drag.
         pb.Refresh()
     End Sub

@@ -129,6 +129,11 @@ Public Class RangeSelectorTests
         AssertValues(10, 40)
         Selector.MinimumGap = 101
         Assert.Equal(30L, Selector.MinimumGap)
+        ' Where neither end has room, the values spread to Minimum and Maximum.
+        Selector.ValueBigger = 60
+        Selector.ValueSmaller = 30
+        Selector.MinimumGap = 80
+        AssertValues(0, 100)
     End Sub
 
     <Fact>
@@ -167,6 +172,10 @@ Public Class RangeSelectorTests
         AssertColor(Color.Yellow, 100, 1)
         Selector.BarHeightPercent = 0
         AssertColor(Color.Blue, 100, 10)
+        ' Each redraw releases the picture that it replaces.
+        Dim shown As Bitmap = Picture()
+        Selector.BarHeightPercent = 50
+        Assert.Throws(Of ArgumentException)(Function() shown.Width)
     End Sub
 
     <Fact>
