@@ -469,7 +469,7 @@ Public Class BillsRangeSelector
     ''' drag.
     ''' </summary>
     Private Sub pb_MouseMove(sender As Object, e As MouseEventArgs) Handles pb.MouseMove
-        Dim temp As Double = 0
+        Dim newValue As Double = 0
         Dim pos As Long
         If isMovingSmaller = True Then
             If e.Button = Windows.Forms.MouseButtons.Left Then
@@ -477,25 +477,25 @@ Public Class BillsRangeSelector
                     pos = e.Location.X - OffsetXY
                     ' Inverse of the position formula. Example: track 180 with pos 36 gives 36 *
                     ' 100 / 180 + 0 = 20.
-                    temp = pos * (cMaximum - cMinimum) / (ControlLargerDimension - SmallerValueSlider.Width - LargerValueSlider.Width) + cMinimum
+                    newValue = pos * (cMaximum - cMinimum) / (ControlLargerDimension - SmallerValueSlider.Width - LargerValueSlider.Width) + cMinimum
 
                 ElseIf (cOrientation = OrientationOption.Vertical) Then ' vertical
                     pos = e.Location.Y - OffsetXY
                     ' Example: height 200 with 10-pixel pointers and pos 154 gives (200 - 154 -
                     ' 10) * 100 / 180 = 20.
-                    temp = (ControlLargerDimension - pos - LargerValueSlider.Height) * (cMaximum - cMinimum) / (ControlLargerDimension - SmallerValueSlider.Height - LargerValueSlider.Height) + cMinimum
+                    newValue = (ControlLargerDimension - pos - LargerValueSlider.Height) * (cMaximum - cMinimum) / (ControlLargerDimension - SmallerValueSlider.Height - LargerValueSlider.Height) + cMinimum
                 End If
                 ' The smaller value may go as high as Maximum - MinimumGap. The bigger value is
                 ' then pushed up below.
-                If temp < cMinimum Then
-                    temp = cMinimum
-                ElseIf temp > cMaximum - cMinimumGap Then
-                    temp = cMaximum - cMinimumGap
+                If newValue < cMinimum Then
+                    newValue = cMinimum
+                ElseIf newValue > cMaximum - cMinimumGap Then
+                    newValue = cMaximum - cMinimumGap
                 End If
-                ValueSmaller = Math.Round(temp)
+                ValueSmaller = Math.Round(newValue)
                 ' The field is also written directly because the setter refuses values above
                 ' ValueBigger - MinimumGap, which a drag may reach.
-                cValueSmaller = Math.Round(temp)
+                cValueSmaller = Math.Round(newValue)
                 RaiseEvent ValueSmallerChanged()
                 getSmallerValueSliderPosition()
                 ' Dragging the smaller pointer into the gap pushes the bigger one ahead of it.
@@ -515,22 +515,22 @@ Public Class BillsRangeSelector
                     pos = e.Location.X - OffsetXY
                     ' Example: track 180 with 10-pixel pointers and pos 154 gives (154 - 10) * 100
                     ' / 180 = 80.
-                    temp = (pos - 1 - (SmallerValueSlider.Width - 1)) * (cMaximum - cMinimum) / (ControlLargerDimension - SmallerValueSlider.Width - LargerValueSlider.Width) + cMinimum
+                    newValue = (pos - 1 - (SmallerValueSlider.Width - 1)) * (cMaximum - cMinimum) / (ControlLargerDimension - SmallerValueSlider.Width - LargerValueSlider.Width) + cMinimum
                 ElseIf (cOrientation = OrientationOption.Vertical) Then ' vertical
                     pos = e.Location.Y - OffsetXY
-                    temp = (ControlLargerDimension - pos - SmallerValueSlider.Height - LargerValueSlider.Height) * (cMaximum - cMinimum) / (ControlLargerDimension - SmallerValueSlider.Height - LargerValueSlider.Height) + cMinimum
+                    newValue = (ControlLargerDimension - pos - SmallerValueSlider.Height - LargerValueSlider.Height) * (cMaximum - cMinimum) / (ControlLargerDimension - SmallerValueSlider.Height - LargerValueSlider.Height) + cMinimum
                 End If
 
                 ' The bigger value may go as low as Minimum + MinimumGap. The smaller value is
                 ' then pushed down below.
-                If temp > cMaximum Then
-                    temp = cMaximum
-                ElseIf temp < cMinimum + cMinimumGap Then
-                    temp = cMinimum + cMinimumGap
+                If newValue > cMaximum Then
+                    newValue = cMaximum
+                ElseIf newValue < cMinimum + cMinimumGap Then
+                    newValue = cMinimum + cMinimumGap
                 End If
-                ValueBigger = Math.Round(temp)
+                ValueBigger = Math.Round(newValue)
                 ' Written directly for the same reason as the smaller value during a drag.
-                cValueBigger = Math.Round(temp)
+                cValueBigger = Math.Round(newValue)
                 RaiseEvent ValueBiggerChanged()
                 getLargerValueSliderPosition()
                 If cValueBigger < cValueSmaller + cMinimumGap Then
